@@ -117,12 +117,12 @@ Public Class frmRegistration
                         If Not String.IsNullOrEmpty(sLine) Then
                             ' Help lines are never copied; they are written again after the module
                             ' entries. The comparison ignores case.
-                            If String.Compare(Strings.Left(sLine, 31), "TalsaTo-Workflow Offline Help", True) = 0 Or String.Compare(Strings.Left(sLine, 30), "TalsaTo-Workflow Online Help", True) = 0 Then
+                            If String.Compare(Strings.Left(sLine, 29), "TalsaTo-Workflow Offline Help", True) = 0 Or String.Compare(Strings.Left(sLine, 28), "TalsaTo-Workflow Online Help", True) = 0 Then
                                 bHelpLine = True 'do not copy help lines as these have traditionally been added by the user and may differ from the standard.
                             End If
 
                             If Not bHelpLine Then 'only execute if not a help line
-                                If String.Compare(Strings.Left(sLine, 26), "Start TalsaTo Validation", True) <> 0 Then
+                                If String.Compare(Strings.Left(sLine, 24), "Start TalsaTo Validation", True) <> 0 Then
                                     bIgnoreLine = True
                                 Else
                                     bValidation = True
@@ -131,7 +131,7 @@ Public Class frmRegistration
                             End If
 
                             If Not bHelpLine Then 'only execute if not a help line
-                                If Not (String.Compare(Strings.Left(sLine, 19), "Start TalsaTo RFQ", True) = 0 Or String.Compare(Strings.Left(sLine, 19), "Get Best RFQ prices", True) = 0 Or String.Compare(Strings.Left(sLine, 16), "Remove RFQ lines", True) = 0 Or String.Compare(Strings.Left(sLine, 12), "End RFQ mode", True) = 0) Then
+                                If Not (String.Compare(Strings.Left(sLine, 17), "Start TalsaTo RFQ", True) = 0 Or String.Compare(Strings.Left(sLine, 19), "Get Best RFQ prices", True) = 0 Or String.Compare(Strings.Left(sLine, 16), "Remove RFQ lines", True) = 0 Or String.Compare(Strings.Left(sLine, 12), "End RFQ mode", True) = 0) Then
                                     bIgnoreLine = True
 
                                 Else 'catch all conditions for RFQ Lines
@@ -142,7 +142,7 @@ Public Class frmRegistration
                             End If
 
                             If Not bHelpLine Then 'only execute if not a help line
-                                If String.Compare(Strings.Left(sLine, 30), "Start TalsaTo Document Split", True) <> 0 Then
+                                If String.Compare(Strings.Left(sLine, 28), "Start TalsaTo Document Split", True) <> 0 Then
                                     bIgnoreLine = True
                                 Else
                                     bDocSplit = True
@@ -152,7 +152,7 @@ Public Class frmRegistration
                             End If
 
                             If Not bHelpLine Then 'only execute if not a help line
-                                If String.Compare(Strings.Left(sLine, 29), "Start TalsaTo Document Open", True) <> 0 Then
+                                If String.Compare(Strings.Left(sLine, 27), "Start TalsaTo Document Open", True) <> 0 Then
                                     bIgnoreLine = True
                                 Else
                                     bDocOpen = True
