@@ -8,6 +8,7 @@ Public Class frmPricing
     Dim iNumLines As Integer 'Stores the number of line items on the RFQ document
     Dim sMarkerField As String 'Stores the type of marker used by QuoteWerks
     Dim sRFQSourceMarker As String 'Stores the RFQ marker given to originating line items
+    Dim hitQW As hit.QW.Application 'The QuoteWerks document, kept for btnOk_Click
 
     'The following cell values are used as a reference while processing the dataset
     Dim cPrtNo As String = "Mfg. Part #"
@@ -40,6 +41,7 @@ Public Class frmPricing
 
 
         InitializeComponent() 'This form is a windows form and uses the initialization process.
+        Me.hitQW = hitQW
         pbar.SetMessageText("Initialising RFQ")
         pbar.SetMainProcessMin(0)
         ' Five main steps are planned; only three are incremented, and the value is forced to the

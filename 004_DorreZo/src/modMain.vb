@@ -1,0 +1,19 @@
+''' <summary>
+''' Get Best RFQ prices, started from the QuoteWerks Tools menu: the RFQ Summary of the active
+''' document, whose Ok writes the chosen vendors' prices into its source lines.
+''' </summary>
+Public Module modMain
+    Private um As New hit.Shared.Response.UserMessaging
+
+    Sub Main()
+        Try
+            Dim hitQW As New hit.QW.Application
+            Dim confMain As New hit.Shared.Config.Settings(My.Application.Info.DirectoryPath & "\cit_main.xml")
+            Dim frm As New frmPricing(hitQW, confMain, confMain.GetOption("RFQMarker"), confMain.GetOption("RFQOriginalMarker"), New hit.QW.frmProgress)
+            frm.ShowDialog()
+        Catch ex As Exception
+            um.FatalErrorMessage("TalsaTo-Workflow Get Best RFQ prices failed." & vbNewLine & vbNewLine & ex.Message)
+        End Try
+    End Sub
+
+End Module
