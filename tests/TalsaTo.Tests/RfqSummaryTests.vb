@@ -32,7 +32,7 @@ Public Class RfqSummaryTests
     <Fact>
     Public Sub OkWritesTheChosenVendorsPricesIntoTheSourceLines()
         Dim sMatrix As String = Nothing
-        RunWithDialog(Of DorreZo.frmPricing)(AddressOf DorreZo.modMain.Main,
+        RunWithDialog(Of DorreZo.frmPricing)(Sub() DorreZo.modMain.Main({"PricingComparison"}),
             Sub(frm)
                 sMatrix = String.Join("|", Grid(frm).Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).OrderBy(Function(h) h)) & ";" &
                     String.Join(";", Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", {"Mfg. Part #", "Quantity", "Selection", "Northwind Supply", "Contoso Trading"}.Select(Function(c) r.Cells(c).Value))))
@@ -44,6 +44,17 @@ Public Class RfqSummaryTests
         Assert.Equal("Contoso Trading|Mfg. Part #|Northwind Supply|Quantity|Vendor;LJ-4000|10||1,234.50|1,210.00;LJ-4000|25||1,199.00|1,180.75;SW-2960|4||850.00|", sMatrix)
         Assert.Equal({"Northwind Supply 1,234.50", "Contoso Trading 1,180.75", " 0", "Northwind Supply 1234.5"}, {Line(0), Line(1), Line(2), Line(4)})
         Assert.Empty(um.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub TheOtherRfqCommandsOpenNoWindow()
+        Dim bShown As Boolean = False
+        RunWithDialog(Of DorreZo.frmPricing)(Sub() DorreZo.modMain.Main({"Start"}), Sub(frm)
+                                                                                    bShown = True
+                                                                                    frm.Close()
+                                                                                End Sub)
+
+        Assert.False(bShown)
     End Sub
 
     <Fact>
