@@ -125,7 +125,7 @@ Public Class frmLineSelect
                         If IsNumeric(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
                             drNewRow.Item(const_sOriginalQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField"))))
                         Else
-                            um.ErrorMessage("Invalid Original Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & sSelected(y).ToString & ".")
+                            um.ErrorMessage("Invalid Original Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & (CInt(sSelected(y)) + 1).ToString & ".")
                             bContinue = False
                             Exit For
                         End If
@@ -145,7 +145,7 @@ Public Class frmLineSelect
                             'Line has already been allocated before
                             drNewRow.Item(const_sAllocatedQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField"))))
                         Else
-                            um.ErrorMessage("Invalid Allocated Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & sSelected(y).ToString & ".")
+                            um.ErrorMessage("Invalid Allocated Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & (CInt(sSelected(y)) + 1).ToString & ".")
                             bContinue = False
                             Exit For
                         End If
@@ -206,7 +206,9 @@ Public Class frmLineSelect
         Dim iRowCounter As Integer
 
         For iRowCounter = 0 To dgvMain.RowCount - 1
-            ' Blank cells are skipped and leave sReturn at its default.
+            ' Every click sets each row afresh, so a quantity cleared since an earlier click is
+            ' not kept. Blank cells are skipped and leave sReturn at its default.
+            sReturn(CInt(dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value) - 1) = -1
             If Not String.IsNullOrEmpty(CStr(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value)) Then
                 If IsNumeric(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value) Then
                     ' Quantities below iMinimumQuantity are ignored without a message.

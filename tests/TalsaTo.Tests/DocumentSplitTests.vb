@@ -81,6 +81,22 @@ Public Class DocumentSplitTests
     End Sub
 
     <Fact>
+    Public Sub AQuantityClearedAfterARefusedOkIsNotTransferred()
+        Run(Sub(frm)
+                Grid(frm).Rows(0).Cells(TransferColumn).Value = "3"
+                Grid(frm).Rows(1).Cells(TransferColumn).Value = "many"
+                Click(frm, "btnOk_Click")
+                Grid(frm).Rows(0).Cells(TransferColumn).Value = ""
+                Grid(frm).Rows(1).Cells(TransferColumn).Value = "2"
+                Click(frm, "btnOk_Click")
+            End Sub)
+
+        Assert.Equal("", Value(0, "CustomNumber02"))
+        Assert.Equal("2", Value(2, "CustomNumber02"))
+        Assert.Equal("Error: Invalid Quantity value for line 3." & vbNewLine & vbNewLine & "Please check and try again.", um.Messages.Single())
+    End Sub
+
+    <Fact>
     Public Sub CancelRecordsNothing()
         Dim sBefore As String = File.ReadAllText(sData)
         Run(Sub(frm)
@@ -100,7 +116,7 @@ Public Class DocumentSplitTests
         TalsaTo_DocumentSplit.modMain.Main()
 
         Assert.Equal({"Fatal: TalsaTo-Workflow Document Split failed." & vbNewLine & vbNewLine & "No Lines Selected",
-                      "Error: Invalid Allocated Quantity(CustomNumber02) value for line 2."}, um.Messages)
+                      "Error: Invalid Allocated Quantity(CustomNumber02) value for line 3."}, um.Messages)
     End Sub
 
     <Theory>
