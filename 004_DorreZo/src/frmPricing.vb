@@ -169,11 +169,11 @@ Public Class frmPricing
             For i = 0 To sQuantities.Length - 1
                 temp = 0
                 pass = 0
-                sQuantity = Split(sQuantities(i), " ")
+                sQuantity = Split(sQuantities(i), "|")
                 strTemp = ""
                 For temp = sQuantity.Length - 1 To 0 Step -1
                     For pass = 0 To temp - 1
-                        If CInt(sQuantity(pass)) > CInt(sQuantity(pass + 1)) Then
+                        If IsNumeric(sQuantity(pass + 1)) AndAlso (Not IsNumeric(sQuantity(pass)) OrElse CInt(sQuantity(pass)) > CInt(sQuantity(pass + 1))) Then
                             strTemp = sQuantity(pass)
                             sQuantity(pass) = sQuantity(pass + 1)
                             sQuantity(pass + 1) = strTemp
@@ -181,6 +181,7 @@ Public Class frmPricing
                         End If
                     Next
                 Next
+                sQuantities(i) = Join(sQuantity, "|")
             Next
 
 
@@ -214,7 +215,7 @@ Public Class frmPricing
                 ' Vendor names become column names, so they must differ from each other and from
                 ' cPrtNo and cQuan; DataTable rejects a duplicate column name.
                 Dim dc3 As DataColumn = New DataColumn(sVendorList(i))
-                dc3.DataType = System.Type.GetType("System.String")
+                dc3.DataType = System.Type.GetType("System.Double")
                 dtPricing.Columns.Add(dc3)
 
             Next
@@ -294,9 +295,9 @@ Public Class frmPricing
                         String.Compare(sVendorList(i), hitQW.GetActiveLineItemValue(z, "Vendor")) = 0 Then
 
                             ' Column i + 2 skips the part and quantity columns to reach vendor i.
-                            ' The cost is shown in "#,##0.00" form, for example 1234.5 as
-                            ' "1,234.50". Exit For keeps the first matching line.
-                            dtPricing.Rows(b)(i + 2) = CDbl(hitQW.GetActiveLineItemValue(z, "UnitCost")).ToString("#,##0.00")
+                            ' The cost is kept as a number and shown in "#,##0.00" form, for
+                            ' example 1234.5 as "1,234.50". Exit For keeps the first matching line.
+                            dtPricing.Rows(b)(i + 2) = CDbl(hitQW.GetActiveLineItemValue(z, "UnitCost"))
                             Exit For
                         End If
                     Next
@@ -304,6 +305,7 @@ Public Class frmPricing
                 pbar.IncrementSubProcess(1)
             Next
             dgPricing.DataSource = dtPricing
+            dgPricing.DefaultCellStyle.Format = "#,##0.00"
             cboSelection = New DataGridViewComboBoxColumn
             cboSelection.Name = cSelection
             cboSelection.HeaderText = "Vendor"
@@ -388,8 +390,8 @@ Public Class frmPricing
                         If String.Compare(sPartNumber, hitQW.GetActiveLineItemValue(j, "ManufacturerPartNumber")) = 0 Then
                             If String.Compare(sQuantity, hitQW.GetActiveLineItemValue(j, "QtyBase")) = 0 Then
                                 ' Every source line with the same part number and quantity gets
-                                ' the cost from the column named by the chosen vendor. That cost
-                                ' is the formatted text shown in the grid.
+                                ' the cost from the column named by the chosen vendor, as the
+                                ' number kept in the grid, not its formatted text.
                                 hitQW.SetActiveDocValue(j, "UnitCost", dgPricing.Rows(x).Cells(dgPricing.Rows(x).Cells(cSelection).Value.ToString).Value.ToString)
                                 hitQW.SetActiveDocValue(j, "Vendor", dgPricing.Rows(x).Cells(cSelection).Value.ToString)
                             End If

@@ -32,17 +32,18 @@ Public Class RfqSummaryTests
     <Fact>
     Public Sub OkWritesTheChosenVendorsPricesIntoTheSourceLines()
         Dim sMatrix As String = Nothing
+        Call New hit.QW.Application().SetActiveDocValue(4, "UnitCost", "1234.567")
         RunWithDialog(Of DorreZo.frmPricing)(Sub() DorreZo.modMain.Main({"PricingComparison"}),
             Sub(frm)
                 sMatrix = String.Join("|", Grid(frm).Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).OrderBy(Function(h) h)) & ";" &
-                    String.Join(";", Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", {"Mfg. Part #", "Quantity", "Selection", "Northwind Supply", "Contoso Trading"}.Select(Function(c) r.Cells(c).Value))))
+                    String.Join(";", Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", {"Mfg. Part #", "Quantity", "Selection", "Northwind Supply", "Contoso Trading"}.Select(Function(c) r.Cells(c).FormattedValue))))
                 Grid(frm).Rows(0).Cells("Selection").Value = "Northwind Supply"
                 Grid(frm).Rows(1).Cells("Selection").Value = "Contoso Trading"
                 Click(frm, "btnOk_Click")
             End Sub)
 
-        Assert.Equal("Contoso Trading|Mfg. Part #|Northwind Supply|Quantity|Vendor;LJ-4000|10||1,234.50|1,210.00;LJ-4000|25||1,199.00|1,180.75;SW-2960|4||850.00|", sMatrix)
-        Assert.Equal({"Northwind Supply 1,234.50", "Contoso Trading 1,180.75", " 0", "Northwind Supply 1234.5"}, {Line(0), Line(1), Line(2), Line(4)})
+        Assert.Equal("Contoso Trading|Mfg. Part #|Northwind Supply|Quantity|Vendor;LJ-4000|10||1,234.57|1,210.00;LJ-4000|25||1,199.00|1,180.75;SW-2960|4||850.00|", sMatrix)
+        Assert.Equal({"Northwind Supply 1234.567", "Contoso Trading 1180.75", " 0", "Northwind Supply 1234.567"}, {Line(0), Line(1), Line(2), Line(4)})
         Assert.Empty(um.Messages)
     End Sub
 
