@@ -184,7 +184,7 @@ Public Class frmRegistration
 
                 ' Collapses runs of "-=" separator lines; after a deletion the same index is
                 ' checked again, so three in a row become one.
-                Dim i As Integer = 0 'delete any existing dashes that have been added by the user
+                Dim i As Integer = 1 'delete any existing dashes that have been added by the user
                 Do While i <= (iMenuOptionsCount - 1)
                     If String.Compare(sMenuOptions(i), "-=") = 0 AndAlso String.Compare(sMenuOptions(i - 1), "-=") = 0 Then
                         ' After the delete, iMenuOptionsCount must stay equal to the array length.
@@ -196,7 +196,7 @@ Public Class frmRegistration
                 Loop
 
                 ' write out the new menu options
-                Using sw As StreamWriter = File.AppendText(sMenuFileName & ".new")
+                Using sw As StreamWriter = File.CreateText(sMenuFileName & ".new")
 
                     Dim bTopSeparatorWritten As Boolean = False
                     For i = 0 To iMenuOptionsCount - 1
