@@ -36,7 +36,7 @@ Public Class frmPricing
         Dim bItemsFound As Boolean 'Used to indicate whether any items were found
 
         Dim cboSelection As DataGridViewComboBoxColumn
-        Dim dataRowArray As DataRow
+        Dim drNewRow As DataRow
         Dim dtPricing As DataTable
 
 
@@ -162,15 +162,9 @@ Public Class frmPricing
 
             Dim temp, pass As Integer
             Dim strTemp As String
-            temp = 0
-            pass = 0
-            strTemp = ""
             'Loop from one to the length of the list
             For i = 0 To sQuantities.Length - 1
-                temp = 0
-                pass = 0
                 sQuantity = Split(sQuantities(i), "|")
-                strTemp = ""
                 For temp = sQuantity.Length - 1 To 0 Step -1
                     For pass = 0 To temp - 1
                         If IsNumeric(sQuantity(pass + 1)) AndAlso (Not IsNumeric(sQuantity(pass)) OrElse CInt(sQuantity(pass)) > CInt(sQuantity(pass + 1))) Then
@@ -196,18 +190,13 @@ Public Class frmPricing
 
             dtPricing = New DataTable
 
-            'Variable "i" will store the number of columns.
-            i = 0
-
-            'Determine the number of columns
-            i = sVendorList.Length + 2
             'Build the columns
             Dim dc1 As DataColumn = New DataColumn(cPrtNo)
-            dc1.DataType = System.Type.GetType("System.String")
+            dc1.DataType = GetType(String)
             dtPricing.Columns.Add(dc1)
 
             Dim dc2 As DataColumn = New DataColumn(cQuan)
-            dc2.DataType = System.Type.GetType("System.String")
+            dc2.DataType = GetType(String)
             dtPricing.Columns.Add(dc2)
 
             For i = 0 To sVendorList.Length - 1
@@ -215,7 +204,7 @@ Public Class frmPricing
                 ' Vendor names become column names, so they must differ from each other and from
                 ' cPrtNo and cQuan; DataTable rejects a duplicate column name.
                 Dim dc3 As DataColumn = New DataColumn(sVendorList(i))
-                dc3.DataType = System.Type.GetType("System.Double")
+                dc3.DataType = GetType(Double)
                 dtPricing.Columns.Add(dc3)
 
             Next
@@ -227,10 +216,6 @@ Public Class frmPricing
             'and then copying the quoted amount.
             'NOTE: The line item has "QtyBase" as it's internal number. Therefore, we will
             'use this as reference.
-            'This section of code provides a count of items to be loaded into the data grid.
-            'The count cannot be determined via the dataTable. For some reason the count does not
-            'reflect the actual number of records loaded into the dataTable when using Rows.Count.
-            j = 0
             ' Split leaves an empty last element after the trailing "|", which the inner loop
             ' skips by stopping at Length - 2. For example, "5|10|" gives {"5", "10", ""} and two
             ' rows.
@@ -238,21 +223,19 @@ Public Class frmPricing
 
                 'The following Split operator separates each segment of sQuantities into individual records.
                 sQuantity = Split(sQuantities(i), "|")
-                'Count the number of items in sQuantity and add to the counter j.
-                j = j + sQuantity.Length
 
                 'This loop transfers the quantity data from the string array sQuantities to
                 'the appropriate row and column and adds them to the dataTable.
                 For x = 0 To sQuantity.Length - 2
 
-                    dataRowArray = dtPricing.NewRow()
+                    drNewRow = dtPricing.NewRow()
 
                     'This line populates the part number column for the current row.
-                    dataRowArray(cPrtNo) = sPrtNoList(i)
+                    drNewRow(cPrtNo) = sPrtNoList(i)
                     'This line populates the quantity column for the current row.
-                    dataRowArray(cQuan) = sQuantity(x)
+                    drNewRow(cQuan) = sQuantity(x)
 
-                    dtPricing.Rows.Add(dataRowArray)
+                    dtPricing.Rows.Add(drNewRow)
 
                 Next 'For x = 0 To sQuantity.Length - 1
             Next
@@ -379,7 +362,7 @@ Public Class frmPricing
         'and the associated cell will be pulled, if any, for the appropriate pricing.
         For x = 0 To dgPricing.RowCount - 1
             ' Rows with no vendor picked are skipped, and their quote lines are left unchanged.
-            If dgPricing.Rows(x).Cells(cSelection).Value Is Nothing = False Then
+            If dgPricing.Rows(x).Cells(cSelection).Value IsNot Nothing Then
                 sPartNumber = dgPricing.Rows(x).Cells(cPrtNo).Value.ToString
                 sQuantity = dgPricing.Rows(x).Cells(cQuan).Value.ToString
 
