@@ -16,21 +16,21 @@ Public Class frmLineSelect
     ''' Indexed by zero-based line position. -1 means the line was not given a quantity, 1 marks a
     ''' selected non-product line, and any other value is the quantity entered for that line.
     ''' </summary>
-    Private sReturn(0) As Integer
+    Private iReturn(0) As Integer
     Private hitQW As QW.Application
     Private um As [Shared].Response.UserMessaging
 
-    Private const_sLineNumberColumn As String = "Line Number"
-    Private const_sManufacturerPartColumn As String = "Manufacturer Part #"
-    Private const_sDescriptionColumn As String = "Description"
-    Private const_sOriginalQuantityColumn As String = "Original Quantity"
-    Private const_sAllocatedQuantityColumn As String = "Allocated Quantity"
-    Private const_sRemainingQuantityColumn As String = "Remaining Quantity"
-    Private const_sQuantityTransferColumn As String = "Quantity To Transfer"
+    Private Const const_sLineNumberColumn As String = "Line Number"
+    Private Const const_sManufacturerPartColumn As String = "Manufacturer Part #"
+    Private Const const_sDescriptionColumn As String = "Description"
+    Private Const const_sOriginalQuantityColumn As String = "Original Quantity"
+    Private Const const_sAllocatedQuantityColumn As String = "Allocated Quantity"
+    Private Const const_sRemainingQuantityColumn As String = "Remaining Quantity"
+    Private Const const_sQuantityTransferColumn As String = "Quantity To Transfer"
 
     Public ReadOnly Property iQuantities() As Integer()
         Get
-            Return sReturn
+            Return iReturn
         End Get
     End Property
 
@@ -73,22 +73,22 @@ Public Class frmLineSelect
         sSelected = Split(hitQW.GetActiveSelectedRows, ",")
         ' ReDim takes an upper bound, so this holds ItemRowCount + 1 entries, enough for every
         ' zero-based line position.
-        ReDim sReturn(hitQW.ItemRowCount)
+        ReDim iReturn(hitQW.ItemRowCount)
 
-        For y = 0 To sReturn.GetUpperBound(0)
-            sReturn(y) = -1
+        For y = 0 To iReturn.GetUpperBound(0)
+            iReturn(y) = -1
         Next
 
         ' Lines with an empty allocated-quantity field get their current QtyBase stored there
         ' first, so that later reads treat it as the original total.
         If bChangeQuantities Then
             For y = 0 To sSelected.Length - 1
-                If String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
+                If String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"))) Then
                     'Line hasn't been allocated/split before so no value exists.
                     'Allocate the quantity value, which represents the total original value,
                     'before the sorting process is applied . This will allow it to be
                     'done dynamically in future.
-                    hitQW.SetActiveDocValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")), hitQW.GetActiveLineItemValue(CInt(sSelected(y)), "QtyBase"))
+                    hitQW.SetActiveDocValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"), hitQW.GetActiveLineItemValue(CInt(sSelected(y)), "QtyBase"))
                 End If
             Next
         End If
@@ -110,7 +110,7 @@ Public Class frmLineSelect
 
             If String.Compare(strTempLineItem, "1") = 0 Then
                 drNewRow = dtTable.NewRow()
-                ' Shown one-based; btnOk_Click subtracts 1 to index sReturn.
+                ' Shown one-based; btnOk_Click subtracts 1 to index iReturn.
                 drNewRow.Item(const_sLineNumberColumn) = CInt(sSelected(y)) + 1
                 drNewRow.Item(const_sManufacturerPartColumn) = hitQW.GetActiveLineItemValue(CInt(sSelected(y)), "ManufacturerPartNumber")
                 drNewRow.Item(const_sDescriptionColumn) = hitQW.GetActiveLineItemValue(CInt(sSelected(y)), "Description")
@@ -118,12 +118,12 @@ Public Class frmLineSelect
                     'get general original quantity
                     'this would be QtyBase if a sort of this document has not been made
                     'otherwise should be pulled from the custom line of CustomEx2
-                    If Not String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
+                    If Not String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"))) Then
                         'The line has been allocated before so a custom value exists.
 
                         'Set the Original Quantity
-                        If IsNumeric(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
-                            drNewRow.Item(const_sOriginalQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField"))))
+                        If IsNumeric(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"))) Then
+                            drNewRow.Item(const_sOriginalQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField")))
                         Else
                             um.ErrorMessage("Invalid Original Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & (CInt(sSelected(y)) + 1).ToString & ".")
                             bContinue = False
@@ -140,10 +140,10 @@ Public Class frmLineSelect
                     ' Here QtyBase is the original and the field holds the amount already
                     ' allocated.
                     drNewRow.Item(const_sOriginalQuantityColumn) = hitQW.GetActiveLineItemValue(CInt(sSelected(y)), "QtyBase")
-                    If Not String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
-                        If IsNumeric(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField")))) Then
+                    If Not String.IsNullOrEmpty(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"))) Then
+                        If IsNumeric(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField"))) Then
                             'Line has already been allocated before
-                            drNewRow.Item(const_sAllocatedQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), CStr(confMain.GetOption("dsAllocatedQuantityField"))))
+                            drNewRow.Item(const_sAllocatedQuantityColumn) = CInt(hitQW.GetActiveLineItemValue(CInt(sSelected(y)), confMain.GetOption("dsAllocatedQuantityField")))
                         Else
                             um.ErrorMessage("Invalid Allocated Quantity(" & confMain.GetOption("dsAllocatedQuantityField") & ") value for line " & (CInt(sSelected(y)) + 1).ToString & ".")
                             bContinue = False
@@ -177,7 +177,7 @@ Public Class frmLineSelect
 
             Else
                 'Note non product type lines
-                sReturn(CInt(sSelected(y))) = 1
+                iReturn(CInt(sSelected(y))) = 1
 
             End If
 
@@ -207,8 +207,8 @@ Public Class frmLineSelect
 
         For iRowCounter = 0 To dgvMain.RowCount - 1
             ' Every click sets each row afresh, so a quantity cleared since an earlier click is
-            ' not kept. Blank cells are skipped and leave sReturn at its default.
-            sReturn(CInt(dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value) - 1) = -1
+            ' not kept. Blank cells are skipped and leave iReturn at its default.
+            iReturn(CInt(dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value) - 1) = -1
             If Not String.IsNullOrEmpty(CStr(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value)) Then
                 If IsNumeric(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value) Then
                     ' Quantities below iMinimumQuantity are ignored without a message.
@@ -216,7 +216,7 @@ Public Class frmLineSelect
                         ' Transfer plus allocated may not exceed original. Example: original 10,
                         ' allocated 4 allows at most 6.
                         If CInt(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value) + CInt(dgvMain.Rows(iRowCounter).Cells(const_sAllocatedQuantityColumn).Value) <= CInt(dgvMain.Rows(iRowCounter).Cells(const_sOriginalQuantityColumn).Value) Then
-                            sReturn(CInt(dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value) - 1) = CInt(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value)
+                            iReturn(CInt(dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value) - 1) = CInt(dgvMain.Rows(iRowCounter).Cells(const_sQuantityTransferColumn).Value)
                             bValueExists = True
                         Else
                             um.ErrorMessage("Invalid Quantity value for line " & dgvMain.Rows(iRowCounter).Cells(const_sLineNumberColumn).Value.ToString & "." & vbNewLine & vbNewLine & "The Allocated Quantity and the Quantity specified are greater than the Original Quantity.")
