@@ -88,7 +88,7 @@ Public Class frmRegistration
     ''' </summary>
     Private Function WriteQWToolsMenu() As Boolean
 
-        Dim cms As String = getProductCode()
+        Dim prodcode As String = getProductCode()
         Dim bValidation As Boolean = False
         Dim bRFQ As Boolean = False
         Dim bDocSplit As Boolean = False
@@ -98,7 +98,7 @@ Public Class frmRegistration
         Try
             Dim iMenuOptionsCount As Integer = 0
             Dim sInstallPath As String = QWLic.getInstallPath()
-            sMenuFilename = sInstallPath & "\menuopts.add"
+            sMenuFileName = sInstallPath & "\menuopts.add"
             If sInstallPath <> "" AndAlso File.Exists(sMenuFileName) Then 'open the Qwtools menu file
                 Dim sLine As String
                 Dim bIgnoreLine As Boolean = False
@@ -206,7 +206,7 @@ Public Class frmRegistration
                     ' running this again keeps earlier modules. For example, if Validation was
                     ' already present and RFQ is chosen, the output ends with "-=", the four RFQ
                     ' lines, "-=", Validation, "-=" and the two help lines.
-                    If bDocOpen Or (cms = "QWDO") Then
+                    If bDocOpen Or (prodcode = "QWDO") Then
                         ' A separator is added before the first TalsaTo entry only when the last
                         ' kept line is neither a separator nor the "[Menu]" header.
                         If String.Compare(sMenuOptions(iMenuOptionsCount - 1), "-=") <> 0 And String.Compare(sMenuOptions(iMenuOptionsCount - 1), "[Menu]") <> 0 Then
@@ -215,7 +215,7 @@ Public Class frmRegistration
                         sw.WriteLine("Start TalsaTo Document Open=" & My.Application.Info.DirectoryPath & "\TalsaTo_DocumentOpen.exe")
                         bTopSeparatorWritten = True
                     End If
-                    If bDocSplit Or (cms = "QWDS") Then
+                    If bDocSplit Or (prodcode = "QWDS") Then
                         If Not bTopSeparatorWritten Then
                             If String.Compare(sMenuOptions(iMenuOptionsCount - 1), "-=") <> 0 And String.Compare(sMenuOptions(iMenuOptionsCount - 1), "[Menu]") <> 0 Then
                                 sw.WriteLine("-=") 'write separator between custom and standard options
@@ -227,7 +227,7 @@ Public Class frmRegistration
                         sw.WriteLine("Start TalsaTo Document Split=" & My.Application.Info.DirectoryPath & "\TalsaTo-DocumentSplit.exe")
                         bTopSeparatorWritten = True
                     End If
-                    If bRFQ Or (cms = "RFQ") Then
+                    If bRFQ Or (prodcode = "RFQ") Then
                         If Not bTopSeparatorWritten Then
                             If String.Compare(sMenuOptions(iMenuOptionsCount - 1), "-=") <> 0 And String.Compare(sMenuOptions(iMenuOptionsCount - 1), "[Menu]") <> 0 Then
                                 sw.WriteLine("-=") 'write separator between custom and standard options
@@ -241,7 +241,7 @@ Public Class frmRegistration
                         sw.WriteLine("End RFQ mode=" & My.Application.Info.DirectoryPath & "\TalsaTo-RFQ.exe Finish")
                         bTopSeparatorWritten = True
                     End If
-                    If bValidation Or (cms = "WF") Then
+                    If bValidation Or (prodcode = "WF") Then
                         If Not bTopSeparatorWritten Then
                             If String.Compare(sMenuOptions(iMenuOptionsCount - 1), "-=") <> 0 And String.Compare(sMenuOptions(iMenuOptionsCount - 1), "[Menu]") <> 0 Then
                                 sw.WriteLine("-=") 'write separator between custom and standard options
