@@ -100,8 +100,8 @@ Public Class frmOpen
                 Dim strArraySuffix As String
 
                 'Populate fields in use
-                Dim lngUBound As Integer = strCaptionList.GetUpperBound(0)
-                For intCnt = 0 To lngUBound
+                Dim intUBound As Integer = strCaptionList.GetUpperBound(0)
+                For intCnt = 0 To intUBound
                     strArraySuffix = intCnt.ToString("00")
 
                     'Filter object
@@ -127,7 +127,7 @@ Public Class frmOpen
                 Next intCnt
 
                 'Hide fields not in use
-                For intCnt = (lngUBound + 1) To pcintNumFilters - 1
+                For intCnt = (intUBound + 1) To pcintNumFilters - 1
                     strArraySuffix = intCnt.ToString("00")
 
                     'Filter object
